@@ -145,7 +145,7 @@ Err_Renamed:
                         Else
                             'Return empty elements if requested.
                             If IncludeEmpty Then
-                                ResultTokens(Count) = New LatinWordType(Nothing)
+                                ResultTokens(Count) = New LatinWordType(DirectCast(Nothing, String))
                                 Count = Count + 1
                             End If
                         End If
@@ -181,7 +181,7 @@ Err_Renamed:
                                     Count = Count + 1
                                 Else
                                     If IncludeEmpty Then
-                                        ResultTokens(Count) = New LatinWordType(Nothing)
+                                        ResultTokens(Count) = New LatinWordType(DirectCast(Nothing, String))
                                         Count = Count + 1
                                     End If
                                 End If
@@ -200,7 +200,7 @@ Err_Renamed:
                                     Count = Count + 1
                                 Else
                                     If IncludeEmpty Then
-                                        ResultTokens(Count) = New LatinWordType(Nothing)
+                                        ResultTokens(Count) = New LatinWordType(DirectCast(Nothing, String))
                                         Count = Count + 1
                                     End If
                                 End If
@@ -232,7 +232,7 @@ Err_Renamed:
                                 Count = Count + 1
                             Else
                                 If IncludeEmpty Then
-                                    ResultTokens(Count) = New LatinWordType(Nothing)
+                                    ResultTokens(Count) = New LatinWordType(DirectCast(Nothing, String))
                                     Count = Count + 1
                                 End If
                             End If

@@ -99,12 +99,12 @@ ErrorHandler:
         For Each p_inf In infList
             ' Records sharing an ending are grouped in file order. A Nothing ending would make the
             ' dictionary throw.
-            If infMap.ContainsKey(p_inf.Ending()) Then
-                infMap(p_inf.Ending()).Add(p_inf)
+            If infMap.ContainsKey(p_inf.Ending) Then
+                infMap(p_inf.Ending).Add(p_inf)
             Else
                 Dim listOfInf As List(Of INFLECTION_RECORD) = New List(Of INFLECTION_RECORD)
                 listOfInf.Add(p_inf)
-                infMap.Add(p_inf.Ending(), listOfInf)
+                infMap.Add(p_inf.Ending, listOfInf)
             End If
         Next
         Return infMap
@@ -252,9 +252,9 @@ ErrorHandler:
         If PART = "N" Then
             stlRec.entry_other = DE.PartEntry.Gender
         ElseIf PART = "PRON" Then
-            stlRec.entry_other = DE.Kind()
+            stlRec.entry_other = DE.Kind
         ElseIf PART = "PACK" Then
-            stlRec.entry_other = DE.Kind()
+            stlRec.entry_other = DE.Kind
         ElseIf PART = "ADJ" Then
             stlRec.entry_other = DE.PartEntry.CO
         ElseIf PART = "NUM" Then
@@ -266,7 +266,7 @@ ErrorHandler:
             ' Adverbs and unrecognised parts carry no declension, so both fields are reset to "0".
             stlRec.Decl_Which = "0"
             stlRec.DECL_VAR = "0"
-            stlRec.entry_other = DE.PartEntry.CO()
+            stlRec.entry_other = DE.PartEntry.CO
         ElseIf PART = "V" Then
             stlRec.entry_other = ""
         ElseIf PART = "PREP" Then

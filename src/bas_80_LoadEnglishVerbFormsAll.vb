@@ -45,7 +45,7 @@ L0:
 
         If englishVerbForms Is Nothing OrElse englishVerbForms.Count = 0 Then Return englishStemLists
 
-        For Each form In englishVerbForms
+        For Each form As List(Of String) In englishVerbForms
             Dim key = form(0)
             If Not englishStemLists.ContainsKey(key) Then
                 englishStemLists.Add(key, form)

@@ -1,5 +1,8 @@
 Imports log4net
 
+' log4net reads its settings (the ql.log file) from the exe's config.
+<Assembly: log4net.Config.XmlConfigurator(Watch:=False)>
+
 Public Module bas_99_Logfile
     Private ReadOnly log As log4net.ILog = log4net.LogManager.GetLogger("bas_99_Logfile")
 
@@ -10,6 +13,15 @@ Public Module bas_99_Logfile
     Public Sub LogFlush()
         ' Waits at most 3000 ms for pending log events.
         LogManager.Flush(3000)
+    End Sub
+
+    ''' <summary>Method-trace entry and exit, gated like DebugDump.</summary>
+    Public Sub LoggerMethodStart(methodName As String)
+        If My.Settings.IsDebugDumpOn Then log.Debug(methodName & ":start")
+    End Sub
+
+    Public Sub LoggerMethodEnd(methodName As String)
+        If My.Settings.IsDebugDumpOn Then log.Debug(methodName & ":end")
     End Sub
 
     '------------------------------------------------------

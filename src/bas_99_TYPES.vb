@@ -40,6 +40,14 @@ Public Module bas_99_TYPES
     Public Const IMPERS = "IMPERS"
 
     ''' <summary>
+    ''' The Decl.Which of a PACK tackon in addons.dit.json: which number of pronoun it goes with.
+    ''' </summary>
+    Public Enum PronounNumberEnum
+        Singular = 1
+        Plural = 2
+    End Enum
+
+    ''' <summary>
     ''' Value type, so copying an element copies all three fields.
     ''' </summary>
     Public Structure PhraseRecord

@@ -5,7 +5,7 @@ Friend Class frmSplashForm
 
     Private ReadOnly log As ILog = LogManager.GetLogger("frmSplashForm")
 
-    Public Sub CenterForm(ByVal frm As Form, Optional ByVal parent As Form = Nothing)
+    Public Sub CenterForm(ByVal frm As System.Windows.Forms.Form, Optional ByVal parent As System.Windows.Forms.Form = Nothing)
 		Dim rc As Rectangle
 
         If Not parent Is Nothing Then
