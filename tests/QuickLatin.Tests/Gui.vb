@@ -38,14 +38,70 @@ Friend Module Gui
     End Sub
 
     ''' <summary>Pumps the message loop until the condition holds, for at most 10 s.</summary>
-    Public Function WaitFor(condition As Func(Of Boolean)) As Boolean
+    Public Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 10000) As Boolean
         Dim sw As Stopwatch = Stopwatch.StartNew()
-        While Not condition() AndAlso sw.ElapsedMilliseconds < 10000
+        While Not condition() AndAlso sw.ElapsedMilliseconds < ms
             Application.DoEvents()
             Thread.Sleep(20)
         End While
         Return condition()
     End Function
+
+    ''' <summary>Texts of the message boxes the program showed; each is answered with its default button.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    Private WithEvents answerer As System.Windows.Forms.Timer
+
+    ''' <summary>Answers message boxes and runs pending actions while the program waits in its own loops.</summary>
+    Public Sub AnswerMessageBoxes()
+        If answerer IsNot Nothing Then Exit Sub
+        answerer = New System.Windows.Forms.Timer With {.Interval = 100}
+        answerer.Start()
+    End Sub
+
+    Public DuringWork As Action
+
+    Private Sub answerer_Tick(sender As Object, e As EventArgs) Handles answerer.Tick
+        If DuringWork IsNot Nothing Then
+            Dim a As Action = DuringWork
+            DuringWork = Nothing
+            a()
+        End If
+        For Each f As System.Windows.Forms.Form In Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Calls a private member of the program, as its own event wiring does.</summary>
+    Public Function Invoke(target As Object, name As String, ParamArray args() As Object) As Object
+        Dim m = target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+        Return m.Invoke(target, args)
+    End Function
+
+    Public Function Field(target As Object, name As String) As Object
+        Return target.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(target)
+    End Function
+
+    ''' <summary>Moves the real pointer over a character of a box, as the user's mouse does.</summary>
+    Public Sub PointAt(box As RichTextBox, charIndex As Integer)
+        Dim p As Point = box.GetPositionFromCharIndex(charIndex)
+        Cursor.Position = box.PointToScreen(New Point(p.X + 3, p.Y + box.Font.Height \ 2))
+        WaitFor(Function() False, 300)
+    End Sub
+
+    ''' <summary>Types text into the Latin box and presses Translate.</summary>
+    Public Sub Translate(latin As String)
+        Forms.frmMain.LatinBox.Text = latin
+        Forms.frmMain.TranslateButton1.PerformClick()
+    End Sub
+
+    Public ReadOnly Property Settings As Global.QuickLatin.My.MySettings
+        Get
+            Return Global.QuickLatin.My.MySettings.Default
+        End Get
+    End Property
 
     ''' <summary>The program's own forms (My.Forms of QuickLatin).</summary>
     Public ReadOnly Property Forms As Global.QuickLatin.My.MyProject.MyForms
@@ -54,12 +110,18 @@ Friend Module Gui
         End Get
     End Property
 
+    Public SplashShown As Boolean
+    Public LatinTextAtStart As String
+
     ''' <summary>Starts the program as My.Application does, once, and waits for frmMain.</summary>
     Public Sub StartProgram()
         Run(Sub()
                 If Forms.frmMain.Visible Then Exit Sub
                 Global.QuickLatin.form.main.basStartup.basStartupMain()
-                WaitFor(Function() Forms.frmMain.Visible)
+                SplashShown = Forms.frmSplashForm.Visible
+                WaitFor(Function() Forms.frmMain.Visible AndAlso Not Forms.frmSplashForm.Visible)
+                LatinTextAtStart = Forms.frmMain.LatinBox.Text
+                AnswerMessageBoxes()
             End Sub)
     End Sub
 End Module

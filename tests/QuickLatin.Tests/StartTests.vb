@@ -1,12 +1,12 @@
 Public Class StartTests
     <Fact>
     Public Sub StartShowsSplashThenMainWindowWithPlaceholder()
+        Gui.StartProgram()
+        Assert.True(Gui.SplashShown)
+        Assert.Equal("Type Latin Text Here", Gui.LatinTextAtStart)
         Gui.Run(Sub()
-                    Global.QuickLatin.form.main.basStartup.basStartupMain()
-                    Assert.True(Gui.Forms.frmSplashForm.Visible)
-                    Assert.True(Gui.WaitFor(Function() Gui.Forms.frmMain.Visible))
+                    Assert.True(Gui.Forms.frmMain.Visible)
                     Assert.False(Gui.Forms.frmSplashForm.Visible)
-                    Assert.Equal("Type Latin Text Here", Gui.Forms.frmMain.LatinBox.Text)
                 End Sub)
     End Sub
 End Class

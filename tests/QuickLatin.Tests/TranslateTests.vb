@@ -1,0 +1,98 @@
+Imports QuickLatin.bas71_EnglishWordForms
+
+Public Class TranslateTests
+    Public Sub New()
+        Gui.StartProgram()
+    End Sub
+
+    <Fact>
+    Public Sub ReadmeExampleFillsEnglishBoxAndCounts()
+        Gui.Run(Sub()
+                    Gui.Translate("Puella rosam amat et rex servos mittit.")
+                    Assert.Equal("the girl the rose he/she/it loves and the king the slaves he/she/it sends.", Gui.Forms.frmMain.EnglishBox.Text)
+                    Assert.Equal("Done.", Gui.Forms.frmMain.StatusBarLabel.Text)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PlaceholderOrEmptyTextDoesNothing()
+        Gui.Run(Sub()
+                    Gui.Forms.frmMain.EnglishBox.Text = "old"
+                    Gui.Translate("Type Latin Text Here")
+                    Assert.Equal("old", Gui.Forms.frmMain.EnglishBox.Text)
+                    Gui.Translate("")
+                    Assert.Equal("", Gui.Forms.frmMain.EnglishBox.Text)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnknownsOnlyListsTheWordsNotFound()
+        Gui.Run(Sub()
+                    Gui.Settings.UnknownsOnly = True
+                    Try
+                        Gui.Messages.Clear()
+                        Gui.Translate("puella xyzzy rosam xyzzy plugh")
+                        Assert.Equal("2 xyzzy" & vbCrLf & "1 plugh", Gui.Forms.frmMain.EnglishBox.Text.Trim())
+                        Assert.Contains(Gui.Messages, Function(m) m.Contains("Unknowns done"))
+                    Finally
+                        Gui.Settings.UnknownsOnly = False
+                    End Try
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StopEndsALongTranslationEarly()
+        Gui.Run(Sub()
+                    Dim f = Gui.Forms.frmMain
+                    Dim words As Integer = 3000
+                    Gui.DuringWork = Sub() f.StopButton1.PerformClick()
+                    Gui.Translate(String.Join(" ", Enumerable.Repeat("puella", words)))
+                    Dim english As Integer = f.EnglishBox.Text.Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Length
+                    Assert.InRange(english, 1, 2 * words - 1)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AlternateLatinAndEnglishInterleavesLines()
+        Gui.Run(Sub()
+                    Gui.Settings.AlternateLatinAndEnglish = True
+                    Try
+                        Gui.Translate("puella rosam amat" & vbLf & "rex servos mittit")
+                        Assert.Equal({"puella rosam amat", "the girl the rose he/she/it loves", "rex servos mittit", "the king the slaves he/she/it sends"},
+                                     Gui.Forms.frmMain.EnglishBox.Lines.Select(Function(l) l.Trim()).ToArray())
+                    Finally
+                        Gui.Settings.AlternateLatinAndEnglish = False
+                    End Try
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub VerbTableGivesPersonTenseAndIrregularForms()
+        Gui.Run(Sub() Gui.Translate("puella"))
+        Dim perfect = bas_71_utils.findTVerbRecord("IND", "ACTIVE", "PERF", "S", "3", False)
+        Assert.Equal("he/she/it", perfect.Word_Person_Prefix)
+        Assert.Equal("has", perfect.Word_Tense_Prefix)
+        Assert.Equal(TVerbEnum.EndingTypeEnum.PAST_PARTICIPLE, perfect.Word_Suffix)
+        Assert.Equal("about to", bas_71_utils.findTVerbRecord("PPL", "ACTIVE", "FUT", "X", "0", True).Word_Tense_Prefix)
+        Assert.Null(bas_71_utils.findTVerbRecord("IND", "ACTIVE", "PERF", "S", "3", True))
+
+        Dim stem As String = "go", suffix As String = "ed"
+        bas_71_utils.lookupStemInAllEnglishVerbForms(stem, TVerbEnum.EndingTypeEnum.PAST_SIMPLE, suffix)
+        Assert.Equal("went", stem & suffix)
+        stem = "walk" : suffix = "ed"
+        bas_71_utils.lookupStemInAllEnglishVerbForms(stem, TVerbEnum.EndingTypeEnum.PAST_SIMPLE, suffix)
+        Assert.Equal("walked", stem & suffix)
+    End Sub
+
+    <Theory>
+    <InlineData("big", "big|bigger|biggest")>
+    <InlineData("happy", "happy|happier|happiest")>
+    <InlineData("large", "large|larger|largest")>
+    <InlineData("high", "high|higher|highest")>
+    <InlineData("beautiful", "beautiful|more beautiful|most beautiful")>
+    <InlineData("good", "good|better|best")>
+    <InlineData("well known", "well known|more well known|most well known")>
+    Public Sub AdjectiveComparison(adjective As String, expected As String)
+        Assert.Equal(expected, New AdjectivestVB.AdjectiveInflector(True).GetAdjectiveInflections(adjective))
+    End Sub
+End Class
