@@ -18,7 +18,8 @@ Public Class frmHelpForm
         Dim page As String = ""
         If Not IntellisenseMap.TryGetValue(helpKey, page) Then Exit Sub
         ' The pages are HTML: tags are dropped and the usual entities restored.
-        Dim text As String = Regex.Replace(page, "<(br|/p|/h\d|/li)[^>]*>", vbLf, RegexOptions.IgnoreCase)
+        Dim text As String = Regex.Replace(page, "<head>.*?</head>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        text = Regex.Replace(text, "<(br|/p|/h\d|/li)[^>]*>", vbLf, RegexOptions.IgnoreCase)
         text = Regex.Replace(text, "<[^>]*>", "")
         text = System.Net.WebUtility.HtmlDecode(text)
         HelpTextBox.Text = Regex.Replace(text, "\n\s*\n+", vbLf).Trim()
