@@ -37,7 +37,7 @@ Public Module basOther
 
             Else
                 sWord = New bas_40_ShowGrammarService()
-                s = s & sWord.ShowGrammarW(bas_40_LatinWordArray_Types.LatinWordArray(i).WordParseArray, bas_40_LatinWordArray_Types.LatinWordArray(i).LatinWord, PreviousWord, NextWord)
+                s = s & sWord.ShowGrammarW(bas_40_LatinWordArray_Types.LatinWordArray(i).WordParseArray, bas_40_LatinWordArray_Types.LatinWordArray(i).LatinWord, NextWord, PreviousWord)
             End If
 
 300:

@@ -1042,7 +1042,8 @@ close_:
                 If Not My.Computer.FileSystem.FileExists(logFile) Then
                     MsgBox("Unable to read log from " & logFile)
                 End If
-                Process.Start("notepad.exe", logFile)
+                ' Quoted, so a path with spaces or backslashes reaches notepad as one argument.
+                Process.Start("notepad.exe", """" & logFile & """")
             Catch ex
                 MsgBox("Unable to read log from " & logFile & " " & ex.Message)
             End Try

@@ -32,7 +32,6 @@ Partial Class frmMeanBaseEditor
         'DataGridView1
         '
         Me.DataGridView1.AutoGenerateColumns = True
-        Me.DataGridView1.DataSource = Me.BindingSource1
         Me.DataGridView1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.DataGridView1.Name = "DataGridView1"
         Me.DataGridView1.TabIndex = 0
