@@ -250,8 +250,8 @@ ROUTINE_ERROR:
             Next
 
             DebugDump(ROUTINE_NAME, "3b PASS_BLOCK for " & LatinWord & "   ParseArray_LAST = " & ParseArray_LAST)
-            'Syncopation
-            Call syncopationService.Syncopation(LatinWord, ParseArray, ParseArray_LAST)
+            'Syncopation, when it is switched on, as in the first pass
+            If GlobalSyncopationOn = 1 Then Call syncopationService.Syncopation(LatinWord, ParseArray, ParseArray_LAST)
         End If
 
 

@@ -9,6 +9,8 @@ Public Class bas_76_Prefix_Syncope
         Dim strErrSource As String = System.Reflection.MethodBase.GetCurrentMethod().Name
         On Error GoTo ErrorHandler
 
+        ' Syncope rules apply only while syncopation is switched on in the options.
+        If GlobalSyncopationOn <> 1 Then Exit Sub
         Dim word As String = normaliseWord(LatinWord)
         ' The first prefix in file order whose remainder parses wins.
         For prefixIndex As Integer = 1 To NUMBER_OF_PREFIXES

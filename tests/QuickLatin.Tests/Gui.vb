@@ -84,6 +84,24 @@ Friend Module Gui
         Return target.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(target)
     End Function
 
+    ''' <summary>While a dialog of the program is open, picks what the user would and presses its OK button.</summary>
+    Public Sub AnswerDialog(dialog As CommonDialog, textBoxField As String, text As String, okButtonField As String)
+        DuringWork = Sub()
+                         CType(Field(dialog, textBoxField, GetType(CommonDialog)), Control).Text = text
+                         CType(Field(dialog, okButtonField, GetType(CommonDialog)), Button).PerformClick()
+                     End Sub
+    End Sub
+
+    Public Function Field(target As Object, name As String, declaredIn As Type) As Object
+        Dim t As Type = target.GetType()
+        While t IsNot Nothing
+            Dim f = t.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If f IsNot Nothing Then Return f.GetValue(target)
+            t = t.BaseType
+        End While
+        Return Nothing
+    End Function
+
     ''' <summary>Moves the real pointer over a character of a box, as the user's mouse does.</summary>
     Public Sub PointAt(box As RichTextBox, charIndex As Integer)
         Dim p As Point = box.GetPositionFromCharIndex(charIndex)
