@@ -364,6 +364,10 @@ Friend Partial Class frmMain
 
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
+            ' Application.Exit below raises FormClosing again; that second call has nothing to do.
+            Static closing As Boolean
+            If closing Then Exit Sub
+            closing = True
             DebugDump("frmMain_FormClosing", "Closing starting")
             ' The cancel flag is raised first so any loop reading it can stop, and DoEvents gives
             ' that loop a chance to see it before settings are saved.
