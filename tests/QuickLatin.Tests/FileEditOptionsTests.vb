@@ -103,7 +103,7 @@ Public Class FileEditOptionsTests
     Public Sub FontMenusSetTheBoxAndTheSetting()
         Gui.Run(Sub()
                     Dim f = Gui.Forms.frmMain
-                    Dim before As Font = f.LatinBox.Font
+                    Dim before() As Font = {f.LatinBox.Font, f.EnglishBox.Font, f.OutBox.Font}
                     PickFontSize(f.CommonDialog1Font, "20")
                     f.mnuLatinBoxFont.PerformClick()
                     Assert.Equal(20, CInt(f.LatinBox.Font.Size))
@@ -114,7 +114,7 @@ Public Class FileEditOptionsTests
                     PickFontSize(f.CommonDialog1Font, "9")
                     f.mnuMiddleBoxFont.PerformClick()
                     Assert.Equal(9, CInt(f.OutBox.Font.Size))
-                    f.LatinBox.Font = before
+                    f.LatinBox.Font = before(0) : f.EnglishBox.Font = before(1) : f.OutBox.Font = before(2)
                 End Sub)
     End Sub
 End Class

@@ -8,15 +8,15 @@ Public Class GrammarTests
         Gui.Run(Sub()
                     Dim f = Gui.Forms.frmMain
                     Gui.Translate("puella rosam amat xyzzy")
-                    Gui.PointAt(f.LatinBox, 1)
+                    Gui.PointAt(f.LatinBox, 1, Function() f.OutBox.Text.Contains("puell.a"))
                     Assert.Contains("puell.a            N      1 1 NOM S F", f.OutBox.Text)
                     Assert.Contains("puella, puellae; F", f.OutBox.Text)
                     Assert.Contains("girl, maiden; young woman", f.OutBox.Text)
-                    Gui.PointAt(f.LatinBox, 14)
+                    Gui.PointAt(f.LatinBox, 14, Function() f.OutBox.Text.Contains("am.at"))
                     Assert.Contains("am.at              V      1 1 PRES ACTIVE  IND 3 S", f.OutBox.Text)
                     Assert.Contains("[he/she/it loves]", f.OutBox.Text)
                     Assert.Contains("amo, amare, amavi, amatus", f.OutBox.Text)
-                    Gui.PointAt(f.LatinBox, 20)
+                    Gui.PointAt(f.LatinBox, 20, Function() f.OutBox.Text.Contains("xyzzy"))
                     Assert.Equal("[No results for xyzzy]", f.OutBox.Text)
                 End Sub)
     End Sub

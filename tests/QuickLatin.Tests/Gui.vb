@@ -102,11 +102,22 @@ Friend Module Gui
         Return Nothing
     End Function
 
-    ''' <summary>Moves the real pointer over a character of a box, as the user's mouse does.</summary>
-    Public Sub PointAt(box As RichTextBox, charIndex As Integer)
+    ''' <summary>
+    ''' Moves the real pointer over a character of a box, as the user's mouse does, and waits for
+    ''' what the move should bring about.
+    ''' </summary>
+    Public Sub PointAt(box As RichTextBox, charIndex As Integer, Optional shows As Func(Of Boolean) = Nothing)
         Dim p As Point = box.GetPositionFromCharIndex(charIndex)
+        box.FindForm().BringToFront()
+        box.FindForm().Activate()
+        Cursor.Position = box.PointToScreen(New Point(p.X + 2, p.Y + box.Font.Height \ 2))
+        WaitFor(Function() False, 100)
         Cursor.Position = box.PointToScreen(New Point(p.X + 3, p.Y + box.Font.Height \ 2))
-        WaitFor(Function() False, 300)
+        If shows Is Nothing Then
+            WaitFor(Function() False, 300)
+        Else
+            WaitFor(shows, 5000)
+        End If
     End Sub
 
     ''' <summary>Types text into the Latin box and presses Translate.</summary>

@@ -7,15 +7,15 @@ Public Class HelpTests
     Public Sub HoverOverAGrammarLineExplainsTheToken()
         Gui.Run(Sub()
                     Dim f = Gui.Forms.frmMain
-                    Gui.Translate("puella amaverunt")
-                    Gui.PointAt(f.LatinBox, 1)
-                    Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("NOM"))
+                    ' One word translated shows its grammar at once, as hovering over it does.
+                    Gui.Translate("puella")
+                    Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("NOM"), Function() f.StatusBarLabel.Text.StartsWith("Case"))
                     Assert.Equal("Case:Nominative", f.StatusBarLabel.Text)
                     Assert.StartsWith("Ln: 0 Col: 3", f.LineCol.Text)
-                    Gui.PointAt(f.LatinBox, 8)
-                    Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("PERF"))
+                    Gui.Translate("amaverunt")
+                    Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("PERF"), Function() f.StatusBarLabel.Text.StartsWith("Tense"))
                     Assert.Equal("Tense:Perfect", f.StatusBarLabel.Text)
-                    Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("amo, amare"))
+                    Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("amo, amare"), Function() f.StatusBarLabel.Text.StartsWith("This is"))
                     Assert.Equal("This is the grammatical form", f.StatusBarLabel.Text)
                 End Sub)
     End Sub
@@ -31,7 +31,7 @@ Public Class HelpTests
                     Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("Impersonal verb w/licet"))
                     Assert.True(Gui.WaitFor(Function() Gui.Forms.frmHelpForm.Visible, 3000))
                     Assert.StartsWith("licet" & vbLf & "'It is allowed'", Gui.Forms.frmHelpForm.HelpTextBox.Text)
-                    Gui.PointAt(f.LatinBox, 1)
+                    Gui.PointAt(f.LatinBox, 1, Function() Not Gui.Forms.frmHelpForm.Visible)
                     Assert.False(Gui.Forms.frmHelpForm.Visible)
                 End Sub)
     End Sub
