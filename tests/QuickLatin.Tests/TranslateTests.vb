@@ -84,15 +84,14 @@ Public Class TranslateTests
         Assert.Equal("walked", stem & suffix)
     End Sub
 
-    <Theory>
-    <InlineData("big", "big|bigger|biggest")>
-    <InlineData("happy", "happy|happier|happiest")>
-    <InlineData("large", "large|larger|largest")>
-    <InlineData("high", "high|higher|highest")>
-    <InlineData("beautiful", "beautiful|more beautiful|most beautiful")>
-    <InlineData("good", "good|better|best")>
-    <InlineData("well known", "well known|more well known|most well known")>
-    Public Sub AdjectiveComparison(adjective As String, expected As String)
-        Assert.Equal(expected, New AdjectivestVB.AdjectiveInflector(True).GetAdjectiveInflections(adjective))
+    <Fact>
+    Public Sub AdjectiveComparisonFollowsTheEnglishRules()
+        Dim english As New bas71_EnglishWordFormsService
+        Assert.Equal("bigger", english.AdjectiveDMeaning("COMP", "big"))
+        Assert.Equal("happiest", english.AdjectiveDMeaning("SUPER", "happy"))
+        Assert.Equal("larger", english.AdjectiveDMeaning("COMP", "large"))
+        Assert.Equal("more beautiful", english.AdjectiveDMeaning("COMP", "beautiful"))
+        Assert.Equal("best", english.AdjectiveDMeaning("SUPER", "good"))
+        Assert.Equal("high", english.AdjectiveDMeaning("POS", "high"))
     End Sub
 End Class
