@@ -15,13 +15,13 @@ Public Module bas_99_Logfile
         LogManager.Flush(3000)
     End Sub
 
-    ''' <summary>Method-trace entry and exit, gated like DebugDump.</summary>
+    ''' <summary>Method-trace entry and exit, through DebugDump.</summary>
     Public Sub LoggerMethodStart(methodName As String)
-        If My.Settings.IsDebugDumpOn Then log.Debug(methodName & ":start")
+        DebugDump(methodName, "start")
     End Sub
 
     Public Sub LoggerMethodEnd(methodName As String)
-        If My.Settings.IsDebugDumpOn Then log.Debug(methodName & ":end")
+        DebugDump(methodName, "end")
     End Sub
 
     '------------------------------------------------------
