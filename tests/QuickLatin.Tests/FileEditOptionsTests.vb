@@ -93,9 +93,9 @@ Public Class FileEditOptionsTests
     ''' <summary>Picks a size in the open font dialog's size list and presses OK.</summary>
     Private Sub PickFontSize(dialog As FontDialog, size As String)
         Gui.DuringWork = Sub()
-                             Dim sizes = CType(Gui.Field(dialog, "fontsizeListBox", GetType(FontDialog)), ListBox)
+                             Dim sizes = CType(Gui.Field(dialog, "fontsizeListBox"), ListBox)
                              sizes.SelectedIndex = sizes.Items.Cast(Of Object).Select(Function(i) i.ToString()).ToList().IndexOf(size)
-                             CType(Gui.Field(dialog, "okButton", GetType(FontDialog)), Button).PerformClick()
+                             CType(Gui.Field(dialog, "okButton"), Button).PerformClick()
                          End Sub
     End Sub
 

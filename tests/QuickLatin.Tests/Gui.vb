@@ -68,7 +68,7 @@ Friend Module Gui
         End If
         For Each f As System.Windows.Forms.Form In Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
             If f.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                Messages.Add(CStr(Field(f, "msgbox_text")))
                 f.Close()
             End If
         Next
@@ -80,19 +80,16 @@ Friend Module Gui
         Return m.Invoke(target, args)
     End Function
 
-    Public Function Field(target As Object, name As String) As Object
-        Return target.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(target)
-    End Function
-
     ''' <summary>While a dialog of the program is open, picks what the user would and presses its OK button.</summary>
     Public Sub AnswerDialog(dialog As CommonDialog, textBoxField As String, text As String, okButtonField As String)
         DuringWork = Sub()
-                         CType(Field(dialog, textBoxField, GetType(CommonDialog)), Control).Text = text
-                         CType(Field(dialog, okButtonField, GetType(CommonDialog)), Button).PerformClick()
+                         CType(Field(dialog, textBoxField), Control).Text = text
+                         CType(Field(dialog, okButtonField), Button).PerformClick()
                      End Sub
     End Sub
 
-    Public Function Field(target As Object, name As String, declaredIn As Type) As Object
+    ''' <summary>A private field of a form or dialog, looked up through its base types.</summary>
+    Public Function Field(target As Object, name As String) As Object
         Dim t As Type = target.GetType()
         While t IsNot Nothing
             Dim f = t.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
