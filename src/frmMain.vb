@@ -397,6 +397,8 @@ Friend Partial Class frmMain
             End If
 
             PositionTheMainWindow()
+            ' Mono keeps the top tool strip panel one row high, which hides the toolbar's row.
+            ToolStripContainer1.TopToolStripPanel.MinimumSize = New Size(0, ToolStrip1.Height + MainMenu1.Height)
 
             If My.Settings.TintedWindows Then
                 ' RGB builds an OLE colour value, which FromOle turns back into a Color.

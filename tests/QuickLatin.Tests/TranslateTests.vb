@@ -44,6 +44,8 @@ Public Class TranslateTests
     Public Sub StopEndsALongTranslationEarly()
         Gui.Run(Sub()
                     Dim f = Gui.Forms.frmMain
+                    Dim panel = f.ToolStripContainer1.TopToolStripPanel
+                    Assert.True(panel.Visible AndAlso panel.ClientRectangle.Contains(f.ToolStrip1.Bounds), "toolbar hidden")
                     Dim words As Integer = 3000
                     Gui.DuringWork = Sub() f.StopButton1.PerformClick()
                     Gui.Translate(String.Join(" ", Enumerable.Repeat("puella", words)))
