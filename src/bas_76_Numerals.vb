@@ -27,7 +27,7 @@ Public Class bas_76_Numerals
     End Function
 
     ''' <summary>A letter smaller than the one after it is subtracted: XIV = 10 - 1 + 5.</summary>
-    Public Function RomanValue(numeral As String) As Integer
+    Private Function RomanValue(numeral As String) As Integer
         Dim total As Integer = 0
         For i As Integer = 0 To numeral.Length - 1
             Dim v As Integer = LetterValue(numeral(i))

@@ -11,7 +11,7 @@ Public Module bas_71_utils
     ''' Reads t_verb.csv from the data folder: a header line, then
     ''' Mood,Voice,Tense,Number,Person,Periphrastic(Y/N),Person prefix,Tense prefix,Irregular stem,Ending name.
     ''' </summary>
-    Public Function LoadTVerbs() As List(Of T_Verb_Record)
+    Private Function LoadTVerbs() As List(Of T_Verb_Record)
         Dim fileName As String = AddTrailingSlash(SpringFilePathConfig.getLocationOfFiles) & GlobalTVerbFileName
         Dim list As New List(Of T_Verb_Record)
         Dim lines() As String = IO.File.ReadAllLines(fileName)
