@@ -127,7 +127,7 @@ Public Class ADDONS_ENTRY
 
     ''' <summary>
     ''' Suffix gets a new SUFFIX_ITEM, but Prefix and Tackon refer to the same instances as in the
-    ''' source entry.
+    ''' source entry. The override fields are copied too.
     ''' </summary>
     Public Sub New(ByVal a As ADDONS_ENTRY)
         Me.New()
@@ -138,6 +138,8 @@ Public Class ADDONS_ENTRY
         Me.MEAN_BASE_CODE = a.MEAN_BASE_CODE
         Me.MEAN_BASE = a.MEAN_BASE
         Me.Mean = a.Mean
+        Me.Override = a.Override
+        Me.Override_Comments = a.Override_Comments
     End Sub
 
     Public Overrides Function ToString() As String

@@ -41,8 +41,8 @@ Public Class bas_75_RunQu
                 Q_Word_Normalised = Subtract_Prefix(LatinWordNormalised, TICKONS(I).PREFIX, TICKONS(I).CONNECT)
             End If
             ' On prefix passes the work continues only when the stripped word differs from
-            ' LatinWord. The last pass always continues.
-            If I = NUMBER_OF_TICKONS + 1 OrElse Q_Word_Normalised <> LatinWord Then
+            ' LatinWordNormalised. The last pass always continues.
+            If I = NUMBER_OF_TICKONS + 1 OrElse Q_Word_Normalised <> LatinWordNormalised Then
                 If I <= NUMBER_OF_TICKONS Then
                     ' The PREFIX record is added before any pronoun found after it, so it comes
                     ' ahead of those parses.

@@ -113,7 +113,7 @@ Public Class basOutbox_WhatType
 
         ' VparLen has ten entries but only the first nine are read, one per VparToken entry.
         VparLen_LAST = 9
-        VparLen(0) = 1 : VparLen(1) = 1 : VparLen(2) = 3 : VparLen(3) = 1 : VparLen(4) = 1 : VparLen(5) = 4 : VparLen(6) = 3 : VparLen(7) = 7 : VparLen(8) = 1 : VparLen(9) = 8
+        VparLen(0) = 1 : VparLen(1) = 1 : VparLen(2) = 3 : VparLen(3) = 1 : VparLen(4) = 1 : VparLen(5) = 4 : VparLen(6) = 7 : VparLen(7) = 3 : VparLen(8) = 1 : VparLen(9) = 8
         VparToken(0) = "WHICH"
         VparToken(1) = "VAR"
         VparToken(2) = "CASE"

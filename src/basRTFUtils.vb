@@ -40,8 +40,6 @@ Public Module basRTFUtils
         If zero_based_pos < 0 Then
             word = ""
         Else
-            ' A position on the last character gives ERROR_VALUE from findStart, and so an empty
-            ' word.
             startnum = findStart(richtext, zero_based_pos + 1)
             If startnum = ERROR_VALUE Then
                 word = ""
@@ -84,7 +82,7 @@ Public Module basRTFUtils
             Return ""
         End If
 
-        Return RichWordOver(richtext, startOfNext)
+        Return RichWordOver(richtext, startOfNext - 1)
 
     End Function
 
@@ -93,8 +91,8 @@ Public Module basRTFUtils
 #Region "  findStart   - "
 
     ''' <summary>
-    ''' A position of zero or less gives 1. The last position and beyond, or a non-word character at
-    ''' the start, give ERROR_VALUE, never SPACE_VALUE.
+    ''' A position of zero or less gives 1. A position past the end, or a non-word character at the
+    ''' start, gives ERROR_VALUE, never SPACE_VALUE.
     ''' </summary>
     Public Function findStart(ByVal richtext As String, ByVal one_based_pos As Integer) As Integer
 
@@ -108,7 +106,7 @@ Public Module basRTFUtils
             Return 1
         End If
 
-        If one_based_pos >= richtext.Length Then
+        If one_based_pos > richtext.Length Then
             Return ERROR_VALUE
         End If
 

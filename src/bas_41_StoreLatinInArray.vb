@@ -118,7 +118,8 @@ Err_Renamed:
         If IncludeEmpty Then
             ReDim Preserve ResultTokens(ExpressionLen)
         Else
-            ReDim Preserve ResultTokens(ExpressionLen \ 2)
+            ' Not half: letters and punctuation can alternate, as in "a,b.", one token a char.
+            ReDim Preserve ResultTokens(ExpressionLen)
         End If
 
         'Index 0 based

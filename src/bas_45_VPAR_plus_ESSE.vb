@@ -93,12 +93,12 @@ Public Class bas_45_VPAR_plus_ESSE
         SA("fueritis").Add(New VERB_RECORD(5, 1, "SUB", "PERF", "ACTIVE", "P", "2"))
         SA("fuerint").Add(New VERB_RECORD(5, 1, "SUB", "PERF", "ACTIVE", "P", "3"))
 
-        SA.Add("fuissem", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "IND", "PLUP", "ACTIVE", "S", "1")})
-        SA.Add("fuisses", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "IND", "PLUP", "ACTIVE", "S", "2")})
-        SA.Add("fuisset", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "IND", "PLUP", "ACTIVE", "S", "3")})
-        SA.Add("fuissemus", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "IND", "PLUP", "ACTIVE", "P", "1")})
-        SA.Add("fuissetis", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "IND", "PLUP", "ACTIVE", "P", "2")})
-        SA.Add("fuissent", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "IND", "PLUP", "ACTIVE", "P", "3")})
+        SA.Add("fuissem", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "SUB", "PLUP", "ACTIVE", "S", "1")})
+        SA.Add("fuisses", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "SUB", "PLUP", "ACTIVE", "S", "2")})
+        SA.Add("fuisset", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "SUB", "PLUP", "ACTIVE", "S", "3")})
+        SA.Add("fuissemus", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "SUB", "PLUP", "ACTIVE", "P", "1")})
+        SA.Add("fuissetis", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "SUB", "PLUP", "ACTIVE", "P", "2")})
+        SA.Add("fuissent", New List(Of VERB_RECORD) From {New VERB_RECORD(5, 1, "SUB", "PLUP", "ACTIVE", "P", "3")})
 
     End Sub
     ''' <summary>
@@ -268,12 +268,12 @@ ERROR_HANDLER_BLOCK:
                     v1.PERSON = SUM_INFO(0).PERSON
                     ' The combined tense comes from the tense of sum: "amatus est" (PRES) gives
                     ' PERF PASSIVE, "amatus erat" (IMPF) gives PLUP PASSIVE, "amatus erit" (FUT)
-                    ' gives FUTP PASSIVE. Mood is kept from sum.
+                    ' and "amatus fuerit" (FUTP) give FUTP PASSIVE. Mood is kept from sum.
                     If SUM_INFO(0).TVM.Tense = "PRES" Or SUM_INFO(0).TVM.Tense = "PERF" Then
                         v1.TVM = New TENSE_VOICE_MOOD_RECORD("PERF", "PASSIVE", SUM_INFO(0).TVM.Mood)
                     ElseIf SUM_INFO(0).TVM.Tense = "IMPF" Or SUM_INFO(0).TVM.Tense = "PLUP" Then
                         v1.TVM = New TENSE_VOICE_MOOD_RECORD("PLUP", "PASSIVE", SUM_INFO(0).TVM.Mood)
-                    ElseIf SUM_INFO(0).TVM.Tense = "FUT" Then
+                    ElseIf SUM_INFO(0).TVM.Tense = "FUT" Or SUM_INFO(0).TVM.Tense = "FUTP" Then
                         v1.TVM = New TENSE_VOICE_MOOD_RECORD("FUTP", "PASSIVE", SUM_INFO(0).TVM.Mood)
                     Else
                         v1.TVM = New TENSE_VOICE_MOOD_RECORD("X", "PASSIVE", SUM_INFO(0).TVM.Mood)

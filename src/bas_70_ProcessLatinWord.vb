@@ -467,9 +467,9 @@ ROUTINE_ERROR:
                 And (DE.Age = "X" OrElse DE.Age > "A") Then
                     OLD = True
                 End If
-                ' NEW is set when some dictionary parse is earlier than "F" in both inflection and
-                ' entry. Once set, it removes every record aged "E" or later.
-                If (XParseArray(N).IR.Age = "X" Or XParseArray(N).IR.Age < "F") _
+                ' NEW is set when some dictionary parse is earlier than "E" in its inflection and
+                ' earlier than "F" in its entry. Once set, it removes every record aged "E" or later.
+                If (XParseArray(N).IR.Age = "X" Or XParseArray(N).IR.Age < "E") _
                 And (DE.Age = "X" OrElse DE.Age < "F") Then
                     [NEW] = True
                 End If

@@ -21,8 +21,8 @@ Public Class bas_75_ApplySuffix
     Public Function Apply_Suffix(latinWord As String, stemEndlistList As List(Of STEM_INFLECTIONLIST), SUFFIX As SUFFIX_ITEM) As List(Of PARSE_RECORD)
 
         ' Returns an empty list when no stem carries the suffix with a fitting ending. Otherwise,
-        ' for each stem, it adds either the dictionary hits or the prefix results, each group
-        ' headed by a suffix record.
+        ' for each stem, it adds either the dictionary hits or, once only, the prefix results,
+        ' each group headed by a suffix record.
         Dim strMETHODNAME As String = System.Reflection.MethodBase.GetCurrentMethod.Name
 
         On Error GoTo Err_Handler
@@ -38,6 +38,7 @@ Public Class bas_75_ApplySuffix
 
             DebugDump(strMETHODNAME, "APPLY_SUFFIX: Hit on suffix " & SUFFIX.SUFFIX & "     " & SUFFIX.ToString)
 
+            Dim prefixTried As Boolean = False
             For Each wordStemEndlistPair In possibleStems
 
                 DebugDump(strMETHODNAME, "STEM = " & wordStemEndlistPair.possibleStemNormalised)
@@ -55,7 +56,6 @@ Public Class bas_75_ApplySuffix
                     DebugDump(strMETHODNAME, "In APPLY_SUFFIX - Search_Dictionaries found rows after suffix: PART=" & SUFFIX.ENTR_ROOT & " Suf='" & SUFFIX.SUFFIX & "' - " & SUFFIX.ToString)
 
                     suffixPR.Add(buildSuffixPR(SUFFIX.SUFFIX, SUFFIX.MNPC))
-                    suffixPR.AddRange(suffixPR)
 
                     For Each pr As PARSE_RECORD In PR_List
                         ' The suffix is appended to each hit's stem after a dot, e.g. stem S and
@@ -63,9 +63,11 @@ Public Class bas_75_ApplySuffix
                         pr.Stem = pr.Stem & "." & SUFFIX.SUFFIX
                         suffixPR.Add(pr)
                     Next 'foreach PARSE_RECORD
-                Else 'Search_Dictionaries found no rows after suffix
+                ElseIf Not prefixTried Then 'Search_Dictionaries found no rows after suffix
                     ' The prefix search receives the original stem list and the suffix item, not
-                    ' the filtered stems. It removes the suffix itself and sees every ending.
+                    ' the filtered stems. It removes the suffix itself and sees every ending, so
+                    ' it gives the same result for every stem and runs only once.
+                    prefixTried = True
                     DebugDump(strMETHODNAME, "SUFFIX_HIT = " & SUFFIX.SUFFIX & " - Now looking for prefix")
                     'Now find prefixes that match after the suffix is removed
 
@@ -73,7 +75,6 @@ Public Class bas_75_ApplySuffix
                     DebugDump(strMETHODNAME, "PREFIXES applied from APPLY_SUFFIXES")
                     If lst.Count <> 0 Then
                         suffixPR.Add(buildSuffixPR(SUFFIX.SUFFIX, SUFFIX.MNPC))
-                        suffixPR.AddRange(suffixPR)
                         For Each pr As PARSE_RECORD In lst
                             ' Only records whose D_K is GEN get the suffix appended. All other
                             ' records keep their stem.

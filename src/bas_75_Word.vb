@@ -345,7 +345,7 @@ ErrorHandler:
     Function isTimeToSwapRows(ByVal SL_I_plus_1 As PARSE_RECORD, ByVal SL_I As PARSE_RECORD) As Boolean
         ' In following conditions the rows are swapped
         If (SL_I_plus_1.MNPC < SL_I.MNPC) Then
-        ElseIf (SL_I_plus_1.MNPC = SL_I.MNPC) AndAlso (SL_I_plus_1.IR.Ending.Length < SL_I.IR.Ending.Length) Then
+        ElseIf (SL_I_plus_1.MNPC = SL_I.MNPC) AndAlso (SL_I_plus_1.IR.Ending.Length > SL_I.IR.Ending.Length) Then
         ElseIf (SL_I_plus_1.MNPC = SL_I.MNPC) AndAlso (SL_I_plus_1.IR.Ending.Length = SL_I.IR.Ending.Length) AndAlso (LT_QUAL(SL_I_plus_1.IR.Qual, SL_I.IR.Qual)) Then
         ElseIf (SL_I_plus_1.MNPC = SL_I.MNPC) AndAlso (SL_I_plus_1.IR.Ending.Length = SL_I.IR.Ending.Length) AndAlso (SL_I_plus_1.IR.Qual.ToString.Equals(SL_I.IR.Qual.ToString)) AndAlso (SL_I_plus_1.D_K < SL_I.D_K) Then
 

@@ -97,6 +97,8 @@ Module bas_76_Tackons
                                 If LTE_DR(newWorkingArray(pRow).IR.Qual.NOUN.DECL, TACKONS(pTackons).ENTR_BASE.Decl) Then
                                     CollectParseArray = True
                                     appliedTackonMatchingWord = True
+                                Else
+                                    newWorkingArray(pRow).LatinWord = "DELETE"
                                 End If
                             Case "PRON"
 

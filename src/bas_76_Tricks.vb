@@ -482,7 +482,8 @@ ErrorHandler:
 
         If Not (Mid$(LatinWord, 1, I_L) = X1) Then Exit Sub
 
-        If (isVowel(Convert.ToChar(Mid$(LatinWord, 1, 1)))) Then Exit Sub
+        ' Only a consonant after the prefix can take the prefix's last letter.
+        If (isVowel(Convert.ToChar(Mid$(LatinWord, I_L + 1, 1)))) Then Exit Sub
 
         ' Drops X1's last letter and doubles the letter that follows the prefix. Example:
         ' "subcurro" with X1 = "sub" gives "su" & "c" & "curro" = "succurro".
@@ -526,7 +527,9 @@ ErrorHandler:
         ' letter has become another one.
         If ((Mid$(LatinWord, 1, I_L - 1)) <> Mid$(X1, 1, I_L - 1)) Then Exit Sub
 
-        If (isVowel(Convert.ToChar(Mid$(LatinWord, 1, 1)))) Then Exit Sub
+        ' The assimilated letter is a consonant, doubled by the letter after it.
+        If (isVowel(Convert.ToChar(Mid$(LatinWord, I_L, 1)))) Then Exit Sub
+        If (Mid$(LatinWord, I_L, 1) <> Mid$(LatinWord, I_L + 1, 1)) Then Exit Sub
 
         ' Restores the full prefix and drops the assimilated letter. Example: "succurro" with X1 =
         ' "sub" gives "sub" & "curro" = "subcurro".
@@ -596,8 +599,8 @@ ErrorHandler:
     End Sub
     ''' <summary>
     ''' Tries "...is" as "...iis", then filters the whole array, not just the new records, keeping
-    ''' only ADJ DECL 1 1 records in DAT or ABL plural. Example: "bonis" is parsed as "bon" &amp;
-    ''' "iis" = "boniis". The word must be longer than three letters.
+    ''' the trick messages and only ADJ DECL 1 1 records in DAT or ABL plural. Example: "bonis" is
+    ''' parsed as "bon" &amp; "iis" = "boniis". The word must be longer than three letters.
     ''' </summary>
     Sub Adj_Terminal_IIS(ByVal LatinWord As String,
                                                                  ByRef WordParseArray() As PARSE_RECORD,
@@ -607,6 +610,7 @@ ErrorHandler:
         Dim TempMsg As String
         Dim TempWord As String
         Dim I As Integer, J As Integer, I_L As Integer
+        Dim kept As Integer = 0
 
         On Error GoTo ErrorHandler
 
@@ -624,11 +628,14 @@ ErrorHandler:
 
         ' Walks downward so that shifting later entries left never skips one still to be checked.
         ' Every record failing the test is removed, whatever its source, including entries present
-        ' before this call; if none match, the count ends at 0.
+        ' before this call; the trick's "XXX" description and meaning records stay while any
+        ' record does, and if none match, the count ends at 0.
         For J = WordParseArray_LAST To 1 Step -1
 
+            If WordParseArray(J).isTricksMessage() Then Continue For
+
             If (WordParseArray(J).IR.Qual.PART = "ADJ") Then
-                If ((WordParseArray(J).IR.Qual.ADJ.DECL.Which = 1) And (WordParseArray(J).IR.Qual.ADJ.DECL.Var = 1) And ((WordParseArray(J).IR.Qual.ADJ.CS = "DAT") Or (WordParseArray(J).IR.Qual.ADJ.CS = "ABL")) And (WordParseArray(J).IR.Qual.ADJ.NUMBER = "P")) Then Continue For
+                If ((WordParseArray(J).IR.Qual.ADJ.DECL.Which = 1) And (WordParseArray(J).IR.Qual.ADJ.DECL.Var = 1) And ((WordParseArray(J).IR.Qual.ADJ.CS = "DAT") Or (WordParseArray(J).IR.Qual.ADJ.CS = "ABL")) And (WordParseArray(J).IR.Qual.ADJ.NUMBER = "P")) Then kept = kept + 1 : Continue For
 
                 For I = J To WordParseArray_LAST - 1
                     WordParseArray(I) = WordParseArray(I + 1)
@@ -643,6 +650,8 @@ ErrorHandler:
             Next
             WordParseArray_LAST = WordParseArray_LAST - 1
         Next J
+        ' The messages alone, with no record to describe, are dropped too.
+        If kept = 0 Then WordParseArray_LAST = 0
 
         Exit Sub
 

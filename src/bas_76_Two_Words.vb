@@ -118,7 +118,7 @@ NEXTINDEX1:
             cWORD.Word(LatinSecondPart, LatinSecondPartNzd, PRE_found, PRE_first_LAST, False)
 
             If PRE_first_LAST = 0 Then GoTo NEXTINDEX
-            DebugDump(ProcName, "HIT second  " & LatinFirstPartNzd & "  PA_LAST = " & PRE_first_LAST)
+            DebugDump(ProcName, "HIT second  " & LatinSecondPartNzd & "  PA_LAST = " & PRE_first_LAST)
 
             PRE_second = Nothing
             PRE_second_FIRST = 0

@@ -57,7 +57,7 @@ Err_Handler:
         GetUniqueMeaning = False
 
         If MNPC < 0 OrElse
-                MNPC > UNIQUES_LIST.Count Then
+                MNPC >= UNIQUES_LIST.Count Then
             Exit Function
         End If
 

@@ -466,56 +466,66 @@ Public Class QUALITY_RECORD
     ''' decide whether that member is written to JSON.
     ''' </summary>
     Function ShouldSerializeNOUN() As Boolean
-        If PART <> "NOUN" Then
+        If PART <> "N" Then
             Return False
         End If
+        Return True
 
     End Function
     Function ShouldSerializeADJ() As Boolean
         If PART <> "ADJ" Then
             Return False
         End If
+        Return True
     End Function
     Function ShouldSerializeADV() As Boolean
         If PART <> "ADV" Then
             Return False
         End If
+        Return True
     End Function
     Function ShouldSerializeNUM() As Boolean
         If PART <> "NUM" Then
             Return False
         End If
+        Return True
     End Function
     Function ShouldSerializePACK() As Boolean
         If PART <> "PACK" Then
             Return False
         End If
+        Return True
     End Function
     Function ShouldSerializePREP() As Boolean
         If PART <> "PREP" Then
             Return False
         End If
+        Return True
     End Function
     Function ShouldSerializePRON() As Boolean
         If PART <> "PRON" Then
             Return False
         End If
+        Return True
     End Function
     Function ShouldSerializeSUPINE() As Boolean
         If PART <> "SUPINE" Then
             Return False
         End If
+        Return True
 
     End Function
     Function ShouldSerializeVERB() As Boolean
-        If PART <> "VERB" Then
+        If PART <> "V" Then
             Return False
         End If
+        Return True
     End Function
     Function ShouldSerializeVPAR() As Boolean
         If PART <> "VPAR" Then
             Return False
         End If
+        Return True
     End Function
 
 

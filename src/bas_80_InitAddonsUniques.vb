@@ -14,7 +14,7 @@ Public Class bas_80_InitAddonsUniques
         If (p_filePathConfig.getLocationOfFiles() = String.Empty) Then
             Throw New System.Exception("No path specified for dictionary files")
         End If
-        m_filePathConfig = m_filePathConfig
+        m_filePathConfig = p_filePathConfig
     End Sub
     Public Sub Initialise_Addons_Uniques()
 

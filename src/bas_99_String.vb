@@ -147,8 +147,6 @@ FunctionError:
         t_separator = ","
         m_start = 1
         m_meaningRecord = Trim(bas_99_Tokenise.GetToken(m_meaningRecord, t_separator, m_start))
-        ' Taken before any pl./sg./abb. prefix below is stripped.
-        len_shortMeaning = Len(m_meaningRecord)
         If Mid(m_meaningRecord, 1, 7) = "TACKON " Or Mid(m_meaningRecord, 1, 7) = "PACKON " Then ' packon take next meaning from string
             m_meaningRecord = Mid(m_meaningRecord, 8) ' delete the 7 characters
             ' The code runs up to the first "=>", else the first space, else the first "-". In
@@ -161,6 +159,8 @@ FunctionError:
                         semicolon_index = InStr(m_meaningRecord, "-")
                     End If
                 End If
+                ' With none of the three, the whole text is the code.
+                If semicolon_index = 0 Then semicolon_index = Len(m_meaningRecord) + 1
                 Meaning_code = Mid(m_meaningRecord, 1, semicolon_index - 1)
                 m_meaningRecord = Mid(m_meaningRecord, semicolon_index)
                 LTrim(m_meaningRecord)
@@ -188,7 +188,9 @@ FunctionError:
                 Meaning_code = "abb."
                 m_meaningRecord = Mid(m_meaningRecord, 5)
             End If
-            ' A trailing "(sg.)" or "(pl.)" also marks number and is cut off.
+            ' A trailing "(sg.)" or "(pl.)" also marks number and is cut off. The length is taken
+            ' after any pl./sg./abb. prefix above is stripped.
+            len_shortMeaning = Len(m_meaningRecord)
             If len_shortMeaning > 5 Then
                 If Mid(m_meaningRecord, len_shortMeaning - 4, 5) = "(sg.)" Then
                     Meaning_code = "sg."
@@ -236,7 +238,7 @@ FunctionError:
         Dim sLen As Integer
 
         sLen = Len(Instring)
-        If sLen > 0 Then
+        If sLen > 1 Then
             If Mid(Instring, 1, 1) = Chr(34) And Mid(Instring, sLen, 1) = Chr(34) Then
                 Instring = Mid(Instring, 2, sLen - 2)
             End If

@@ -192,17 +192,18 @@ Friend Partial Class frmMain
 
             cursor = New rtbMouseInfo(LatinBox)
 
-            ' The status label is set to the word under the pointer, so comparing against it skips
-            ' a re-parse while the pointer stays on the same word.
-            If cursor.txt <> "" And StatusBarLabel.Text <> cursor.txt Then
+            ' The status label is set to the word under the pointer, or to the Shift hint naming it,
+            ' so comparing against both skips a re-parse while the pointer stays on the same word.
+            Dim shiftHint As String = "Hold down [Shift] key and move cursor out of Latin Box to keep looking at " & cursor.txt
+            If cursor.txt <> "" And StatusBarLabel.Text <> cursor.txt And StatusBarLabel.Text <> shiftHint Then
 
                 setOutboxText(cursor.txt, cursor.nextWord, cursor.previousWord)
 
                 If OutBox.Text <> "" Then
-                    StatusBarLabel.Text = "Hold down [Shift] key and move cursor out of Latin Box to keep looking at " & cursor.txt
+                    StatusBarLabel.Text = shiftHint
+                Else
+                    StatusBarLabel.Text = cursor.txt
                 End If
-
-                StatusBarLabel.Text = cursor.txt
                 Return
             End If
 
@@ -516,8 +517,8 @@ Friend Partial Class frmMain
             strLineCode = OutBoxArray(currentCursorPosition.lineNo).sameMnpcGroupFK.getGrammarDataList()(0).PR.D_K
 
             ' Only entries whose first grammar record has D_K "GEN" load their fields. For any
-            ' other entry only the form box changes, to the refusal text, and the other boxes keep
-            ' what they held.
+            ' other entry the form box shows the refusal text and the MNPC box is emptied, so OK
+            ' in the dialog writes nothing.
             If strLineCode = "GEN" Then
                 'only allow generated meanings to be editted
                 frmMeanBaseEditorDlg.FormBox.Text = DE_LIST(itemn).Form
@@ -526,6 +527,7 @@ Friend Partial Class frmMain
                 frmMeanBaseEditorDlg.NotesBox.Text = DE_LIST(itemn).Notes
             Else
                 frmMeanBaseEditorDlg.FormBox.Text = "Editing this entry is not allowed."
+                frmMeanBaseEditorDlg.MNPC.Text = ""
                 Exit Sub
             End If
 
@@ -1047,6 +1049,7 @@ close_:
             Try
                 If Not My.Computer.FileSystem.FileExists(logFile) Then
                     MsgBox("Unable to read log from " & logFile)
+                    Exit Sub
                 End If
                 ' Quoted, so a path with spaces or backslashes reaches notepad as one argument.
                 Process.Start("notepad.exe", """" & logFile & """")
@@ -1170,7 +1173,8 @@ close_:
             Application.DoEvents()
 
             stopwatch = Stopwatch.StartNew()
-            ' Rownum keeps the DE_LIST index as text.
+            ' Rownum keeps the DE_LIST index as text. The list is refilled on each opening.
+            myList.Clear()
             For i As Integer = 0 To DE_LIST.Count - 1
                 Dim item = New MeanBaseEditorData
                 item.Rownum = CStr(i)
@@ -1204,8 +1208,9 @@ close_:
             dlgResult = frmMeanBaseEditorDlg.ShowDialog()
             ' On OK, the trimmed boxes go back into DE_LIST at the index left in the MNPC box, and
             ' SaveDictionary writes them out. The grammar box is then re-rendered for the same
-            ' word so the new one-word meaning shows.
-            If dlgResult = Windows.Forms.DialogResult.OK Then
+            ' word so the new one-word meaning shows. An empty MNPC box (a refused entry) writes
+            ' nothing.
+            If dlgResult = Windows.Forms.DialogResult.OK AndAlso frmMeanBaseEditorDlg.MNPC.Text <> "" Then
                 'save it back to live format
                 DE_LIST(CInt(frmMeanBaseEditorDlg.MNPC.Text)).MeanBase = (frmMeanBaseEditorDlg.MeanBaseBox.Text).Trim
                 DE_LIST(CInt(frmMeanBaseEditorDlg.MNPC.Text)).Mean = (frmMeanBaseEditorDlg.MeaningBox.Text).Trim

@@ -10,7 +10,7 @@ Friend Class frmOptions
     ' ************************************
     Private Sub CancelButton_Renamed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButton_Renamed.Click
         Try
-            ' Cancel writes nothing, so the next Activated shows the stored values again.
+            ' Cancel writes nothing, so the next showing loads the stored values again.
             Me.Hide()
         Catch ex As Exception
             log.Error(ex)
@@ -21,10 +21,11 @@ Friend Class frmOptions
     ' *************************************
     '   Startup
     ' *************************************
-    Private Sub frmOptions_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
-        ' Activated fires every time the dialog regains focus, not only on first show, so checkbox
-        ' edits not yet confirmed are reset from settings whenever the user switches back to it.
+    Private Sub frmOptions_VisibleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.VisibleChanged
+        ' The checkboxes are loaded from settings each time the dialog is shown, and not when it
+        ' only regains focus, so edits not yet confirmed are kept while the user switches away.
         Try
+            If Not Me.Visible Then Exit Sub
 
             ' Startup Screen Positions
             If My.Settings.SaveWindowPositions Then

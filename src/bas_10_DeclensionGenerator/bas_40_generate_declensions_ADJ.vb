@@ -106,17 +106,13 @@ reaper:
         If CmpResult <> 0 Then
             Return CmpResult
         End If
-        ' This changes the records in place, so an "X" Freq or Age is stored as a space after the
-        ' sort. A space sorts ahead of letter codes.
-        If x.Freq = "X" Then x.Freq = " "
-        If y.Freq = "X" Then y.Freq = " "
-        CmpResult = x.Freq.CompareTo(y.Freq)
+        ' An "X" Freq or Age is compared as a space, which sorts ahead of letter codes. The
+        ' records themselves are not changed.
+        CmpResult = If(x.Freq = "X", " ", x.Freq).CompareTo(If(y.Freq = "X", " ", y.Freq))
         If CmpResult <> 0 Then
             Return CmpResult
         End If
-        If x.Age = "X" Then x.Age = " "
-        If y.Age = "X" Then y.Age = " "
-        CmpResult = x.Age.CompareTo(y.Age)
+        CmpResult = If(x.Age = "X", " ", x.Age).CompareTo(If(y.Age = "X", " ", y.Age))
         If CmpResult <> 0 Then
             Return CmpResult
         End If

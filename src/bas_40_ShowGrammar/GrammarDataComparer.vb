@@ -18,11 +18,13 @@ Public Class GrammarDataComparer : Implements IComparer(Of GrammarData)
 
         If one.PR.IR.Qual.PART Is Nothing OrElse one.PR.IR.Qual.PART = "" Then Throw New ShowGrammarException("Programming error - GrammarData.PR.IR.QUAL.PART must be set")
 
-        ' A nominative participle line goes before a verb line whose stem starts with "PPL+". The
-        ' supine check below does the same for "SUPINE +" stems.
+        ' A nominative participle line goes before a verb line whose stem starts with "PPL+", in
+        ' either argument order. The supine checks below do the same for "SUPINE +" stems.
         If one.PR.IR.Qual.PART = "VPAR" AndAlso one.PR.IR.Qual.VPAR.CS = "NOM" AndAlso other.PR.IR.Qual.PART = "V" AndAlso other.PR.Stem.StartsWith("PPL+") Then Return NO_SWAP
+        If other.PR.IR.Qual.PART = "VPAR" AndAlso other.PR.IR.Qual.VPAR.CS = "NOM" AndAlso one.PR.IR.Qual.PART = "V" AndAlso one.PR.Stem.StartsWith("PPL+") Then Return DO_SWAP
 
         If one.PR.IR.Qual.PART = "SUPINE" AndAlso one.PR.IR.Qual.SUPINE.CS = "ACC" AndAlso other.PR.IR.Qual.PART = "V" AndAlso other.PR.Stem.StartsWith("SUPINE +") Then Return NO_SWAP
+        If other.PR.IR.Qual.PART = "SUPINE" AndAlso other.PR.IR.Qual.SUPINE.CS = "ACC" AndAlso one.PR.IR.Qual.PART = "V" AndAlso one.PR.Stem.StartsWith("SUPINE +") Then Return DO_SWAP
 
         '---------------------------------------------------------------------------
         ' Order of precedence will be :
@@ -63,8 +65,11 @@ Public Class GrammarDataComparer : Implements IComparer(Of GrammarData)
                         Return NO_SWAP
                     ElseIf n1 = n2 Then
                         ' Within the same case and number, genders sort M, F, N, C, X. An unlisted
-                        ' gender scores 0 and comes first.
-                        If GetSortOrderForGender(one.getDisplayGrammarLineNounGender()) <= GetSortOrderForGender(other.getDisplayGrammarLineNounGender()) Then
+                        ' gender scores 0 and comes first. The same gender falls back to the text
+                        ' order of the display line.
+                        If GetSortOrderForGender(one.getDisplayGrammarLineNounGender()) < GetSortOrderForGender(other.getDisplayGrammarLineNounGender()) Then
+                            Return NO_SWAP
+                        ElseIf GetSortOrderForGender(one.getDisplayGrammarLineNounGender()) = GetSortOrderForGender(other.getDisplayGrammarLineNounGender()) AndAlso one.displayGrammarLine < other.displayGrammarLine Then
                             Return NO_SWAP
                         Else
                             Return DO_SWAP

@@ -223,7 +223,7 @@ Public Class SyntaxNoteService
         ' Result Clause NOTE: INS and IO would be better for showing word variations -que is both here as SUBJ & DAT
         '############################################################################################################
 
-        If grammarRow.PR.IR.Qual.PART = "ADV" And
+        If (grammarRow.PR.IR.Qual.PART = "ADV" Or grammarRow.PR.IR.Qual.PART = "ADJ") And
                 (grammarRow.PR.ShowGrammar_DictionaryForm.StartsWith("talis, talis, tale") Or
                 grammarRow.PR.ShowGrammar_DictionaryForm.StartsWith("tantus, tanta, tantum") Or
                 LatinWord = "tot" Or
@@ -411,7 +411,7 @@ Public Class SyntaxNoteService
         '############################################################################################################
         ' Conditional sentences
         '############################################################################################################
-        If (LatinWord = "si" Or LatinWord = "nisi" Or LatinWord = "quodsi" Or LatinWord = "sin" Or LatinWord = "sive" Or LatinWord = "seu" Or LatinWord = "donec") Then
+        If (LatinWord = "si" Or LatinWord = "nisi" Or LatinWord = "quodsi" Or LatinWord = "sin" Or LatinWord = "siue" Or LatinWord = "seu" Or LatinWord = "donec") Then
             result.Add(New SyntaxNote("Conditional sentence if-clause: " & LatinWord & " introduces the protasis/if-clause, always in SUBJ.",
                                            IntellisenseModule.HelpKeyEnum.CONDITIONAL_CLAUSE, MNPC))
         End If

@@ -18,6 +18,10 @@ Public Class GrammarTests
                     Assert.Contains("amo, amare, amavi, amatus", f.OutBox.Text)
                     Gui.PointAt(f.LatinBox, 20, Function() f.OutBox.Text.Contains("xyzzy"))
                     Assert.Equal("[No results for xyzzy]", f.OutBox.Text)
+                    ' The last letter of the text still names its word.
+                    Gui.Translate("rosam amat")
+                    Gui.PointAt(f.LatinBox, 9, Function() f.OutBox.Text.Contains("am.at"))
+                    Assert.Contains("am.at", f.OutBox.Text)
                 End Sub)
     End Sub
 
@@ -44,6 +48,52 @@ Public Class GrammarTests
         Assert.Equal("qui, quae, quod", svc.CreateDictionaryForm(Entry("PRON", 1, 0, "qu,cu,,")))
         Assert.Equal("hic, haec, hoc", svc.CreateDictionaryForm(Entry("PRON", 3, 1, "h,h,,")))
         Assert.Equal("cum; ADV", svc.CreateDictionaryForm(Entry("ADV", 0, 0, "cum,,,")))
+    End Sub
+
+    <Fact>
+    Public Sub GrammarLinesSortTheSameEitherWayRound()
+        Dim line = Function(part As String, stem As String, text As String)
+                       Dim pr As New PARSE_RECORD With {.Stem = stem}
+                       pr.IR.Qual.PART = part
+                       pr.IR.Qual.VPAR.CS = "NOM"
+                       Return New bas_40_ShowGrammar.GrammarData(pr) With {.displayGrammarLine = text}
+                   End Function
+        Dim order As New bas_40_ShowGrammar.GrammarDataComparer
+        Dim girl = line("N", "puell", "puell.a            N      1 1 NOM S F                   [the girl]")
+        Dim aGirl = line("N", "puell", "puell.a            N      1 1 NOM S F                   [a girl]")
+        Assert.Equal(-order.Compare(girl, aGirl), order.Compare(aGirl, girl))
+        Dim participle = line("VPAR", "amat", "amat.us            VPAR   1 1 NOM S M PERF PASSIVE PPL")
+        Dim compound = line("V", "PPL+est", "PPL+est.           V      1 1 PERF PASSIVE IND 3 S")
+        Assert.Equal(-1, order.Compare(participle, compound))
+        Assert.Equal(1, order.Compare(compound, participle))
+    End Sub
+
+    <Fact>
+    Public Sub QuPronounsAreFoundOnceWhateverTheCapitals()
+        Gui.Run(Sub() Gui.Translate("puella"))
+        Dim saved() As PREFIX_ITEM = TICKONS, savedCount As Integer = NUMBER_OF_TICKONS
+        TICKONS = {Nothing, New PREFIX_ITEM With {.PREFIX = "ali", .CONNECT = "", .MNPC = 1}}
+        NUMBER_OF_TICKONS = 1
+        Try
+            Dim lower = New bas_75_RunQu().Run_Qu("quae", "quae")
+            Assert.NotEmpty(lower)
+            Assert.Equal(lower.Count, New bas_75_RunQu().Run_Qu("Quae", "quae").Count)
+        Finally
+            TICKONS = saved
+            NUMBER_OF_TICKONS = savedCount
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AgeSweepKeepsALoneLaterReading()
+        Gui.Run(Sub() Gui.Translate("puella"))
+        Dim later As New PARSE_RECORD With {.D_K = "GEN", .MNPC = 2}
+        later.IR.Qual.PART = "N"
+        later.IR.Age = "E"
+        later.IR.Freq = "A"
+        Dim arr() As PARSE_RECORD = {Nothing, later}, last As Integer = 1
+        Call New bas_70_ProcessLatinWord().List_Sweep(arr, last)
+        Assert.Equal(1, last)
     End Sub
 
     <Fact>

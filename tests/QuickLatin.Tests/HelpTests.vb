@@ -17,6 +17,12 @@ Public Class HelpTests
                     Assert.Equal("Tense:Perfect", f.StatusBarLabel.Text)
                     Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("amo, amare"), Function() f.StatusBarLabel.Text.StartsWith("This is"))
                     Assert.Equal("This is the grammatical form", f.StatusBarLabel.Text)
+                    ' A participle line has voice before mood, as a verb line does.
+                    Gui.Translate("amatus")
+                    Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("PASSIVE") + 5, Function() f.StatusBarLabel.Text.StartsWith("Voice"))
+                    Assert.Equal("Voice:PASSIVE", f.StatusBarLabel.Text)
+                    Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("PPL"), Function() f.StatusBarLabel.Text.StartsWith("Mood"))
+                    Assert.Equal("Mood:Participle", f.StatusBarLabel.Text)
                 End Sub)
     End Sub
 

@@ -42,6 +42,9 @@ Public Class MenuTests
                     Assert.Equal("girl", grid.Rows(1).Cells("OneWordMeaning").Value)
                     Assert.Equal(DataGridViewAutoSizeColumnMode.Fill, grid.Columns(3).AutoSizeMode)
                     Gui.Forms.frmMeanBaseEditor.Hide()
+                    Gui.Invoke(Gui.Forms.frmMain, "MeanBaseEditorToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                    Assert.Equal(DE_LIST.Count, grid.Rows.Count - If(grid.AllowUserToAddRows, 1, 0))
+                    Gui.Forms.frmMeanBaseEditor.Hide()
                 End Sub)
     End Sub
 
@@ -138,6 +141,16 @@ Public Class MenuTests
                                                  LoadDictionary()
                                                  Assert.Equal("maiden", DE_LIST(1).MeanBase)
                                                  Assert.Equal("puella, puellae; F", DE_LIST(1).Form)
+
+                                                 ' A refused (not generated) entry: OK in the dialog writes nothing.
+                                                 Gui.Translate("alte")
+                                                 Gui.PointAt(f.OutBox, f.OutBox.Text.IndexOf("SUFFIX"))
+                                                 Gui.Invoke(f, "OutBox_MouseDown1", f.OutBox, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+                                                 Assert.Equal("Editing this entry is not allowed.", Gui.Forms.frmMeanBaseEditorDlg.FormBox.Text)
+                                                 f.OutBoxContextMenuStrip.Close()
+                                                 Gui.DuringWork = Sub() Gui.Forms.frmMeanBaseEditorDlg.OK_Button.PerformClick()
+                                                 Gui.Invoke(f, "EditMeanBaseToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                                                 Assert.Single(DE_LIST, Function(d) d.MeanBase = "maiden")
                                              End Sub)
                 End Sub)
     End Sub

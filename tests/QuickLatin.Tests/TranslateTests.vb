@@ -55,6 +55,27 @@ Public Class TranslateTests
     End Sub
 
     <Fact>
+    Public Sub CompoundTensesAndLongerEndingsGiveTheirEnglish()
+        Gui.Run(Sub()
+                    Dim f = Gui.Forms.frmMain
+                    Gui.Translate("amatus fuisset")
+                    Assert.Equal("he/she/it would have been loved", f.EnglishBox.Text)
+                    Gui.Translate("amatus fuerit")
+                    Assert.Equal("he/she/it will have been loved", f.EnglishBox.Text)
+                    Gui.Translate("amatis")
+                    Assert.Equal("you love", f.EnglishBox.Text)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OneLetterWordsBetweenPunctuationTranslate()
+        Gui.Run(Sub()
+                    Gui.Translate("V, X.")
+                    Assert.Equal("5, 10.", Gui.Forms.frmMain.EnglishBox.Text)
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AlternateLatinAndEnglishInterleavesLines()
         Gui.Run(Sub()
                     Gui.Settings.AlternateLatinAndEnglish = True
