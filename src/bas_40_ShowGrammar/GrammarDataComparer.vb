@@ -67,9 +67,9 @@ Public Class GrammarDataComparer : Implements IComparer(Of GrammarData)
                         ' Within the same case and number, genders sort M, F, N, C, X. An unlisted
                         ' gender scores 0 and comes first. The same gender falls back to the text
                         ' order of the display line.
-                        If GetSortOrderForGender(one.getDisplayGrammarLineNounGender()) < GetSortOrderForGender(other.getDisplayGrammarLineNounGender()) Then
-                            Return NO_SWAP
-                        ElseIf GetSortOrderForGender(one.getDisplayGrammarLineNounGender()) = GetSortOrderForGender(other.getDisplayGrammarLineNounGender()) AndAlso one.displayGrammarLine < other.displayGrammarLine Then
+                        Dim g1 As Integer = GetSortOrderForGender(one.getDisplayGrammarLineNounGender())
+                        Dim g2 As Integer = GetSortOrderForGender(other.getDisplayGrammarLineNounGender())
+                        If g1 < g2 OrElse (g1 = g2 AndAlso one.displayGrammarLine < other.displayGrammarLine) Then
                             Return NO_SWAP
                         Else
                             Return DO_SWAP
