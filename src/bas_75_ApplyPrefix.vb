@@ -97,7 +97,7 @@ Err_Handler:
             End If
 
             Dim possibleStemNormalisedWithoutPrefix = Subtract_Prefix(wordWithoutSuffixNormal, PREFIX, CONNECT)
-            If possibleStemNormalisedWithoutPrefix = stemEndlist.possibleStemNormalised Then Continue For
+            If possibleStemNormalisedWithoutPrefix = wordWithoutSuffixNormal Then Continue For
 
             Dim modifiedPossibleStem As String = stemEndlist.possibleStem
             Dim modifiedWordWithoutSuffixNormal As String = wordWithoutSuffixNormal

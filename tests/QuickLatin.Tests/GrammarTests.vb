@@ -117,6 +117,11 @@ Public Class GrammarTests
                     Assert.Equal("you have loved in", f.EnglishBox.Text)
                     Assert.Contains("in.                PREFIX", f.OutBox.Text)
                     Assert.Contains("amav.isti          V      1 1 PERF ACTIVE  IND 2 S", f.OutBox.Text)
+                    Gui.Translate("realte")
+                    Assert.Equal("high back", f.EnglishBox.Text)
+                    ' After the suffix is taken off, a stem that does not begin with the prefix has none.
+                    Dim ralte As New STEM_INFLECTIONLIST("ralte", "ralte", New List(Of INFLECTION_RECORD))
+                    Assert.Empty(New bas_75_ApplyPrefix().FindPossibleStemsForPrefix({ralte}.ToList(), "e", "", "re", ""))
                     Dim arr() As PARSE_RECORD = Nothing, last As Integer = 0
                     Call New bas_76_Prefix_Syncope().Prefix_Syncope("rosam", arr, last)
                     Assert.Equal(0, last)
