@@ -117,8 +117,9 @@ Public Class GrammarTests
                     Assert.Equal("you have loved in", f.EnglishBox.Text)
                     Assert.Contains("in.                PREFIX", f.OutBox.Text)
                     Assert.Contains("amav.isti          V      1 1 PERF ACTIVE  IND 2 S", f.OutBox.Text)
-                    Gui.Translate("realte")
-                    Assert.Equal("high back", f.EnglishBox.Text)
+                    ' A capital first letter, as at a sentence's start, gets the same prefix reading.
+                    Gui.Translate("realte Realte")
+                    Assert.Equal("high back high back", f.EnglishBox.Text)
                     ' After the suffix is taken off, a stem that does not begin with the prefix has none.
                     Dim ralte As New STEM_INFLECTIONLIST("ralte", "ralte", New List(Of INFLECTION_RECORD))
                     Assert.Empty(New bas_75_ApplyPrefix().FindPossibleStemsForPrefix({ralte}.ToList(), "e", "", "re", ""))
