@@ -31,10 +31,11 @@ Public Class bas_75_ApplyPrefix
         ' Prefixes are read from index 1 through NUMBER_OF_PREFIXES. The first-letter test below
         ' needs a non-empty latinWord and non-empty prefixes, or Substring throws and the handler
         ' re-raises. It reads the word normalised, as the stems are, so "Realte" is tried like "realte".
+        Dim latinWordNormal As String = normaliseWord(latinWord)
         For prefixIndex As Integer = 1 To NUMBER_OF_PREFIXES
 
             'Do we have a prefix starting with a particular letter
-            If PREFIXES(prefixIndex).PREFIX.Substring(0, 1) <> normaliseWord(latinWord).Substring(0, 1) Then Continue For
+            If PREFIXES(prefixIndex).PREFIX.Substring(0, 1) <> latinWordNormal.Substring(0, 1) Then Continue For
 
             'Does the prefix match the end of one of the word/suffix combinations
             Dim possibleStems = FindPossibleStemsForPrefix(stemEndlistList, SUFFIX.SUFFIX, SUFFIX.CONNECT, PREFIXES(prefixIndex).PREFIX, PREFIXES(prefixIndex).CONNECT)
