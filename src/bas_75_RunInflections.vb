@@ -11,7 +11,7 @@ Public Class bas_75_RunInflections
         Dim ProcName As String = System.Reflection.MethodBase.GetCurrentMethod().Name
         On Error GoTo Err_Handler
 
-        Dim stemEndingPairs As Global.QuickLatin.STEM_ENDING_PAIR()
+        Dim stemEndingPairs As STEM_ENDING_PAIR()
         Dim inflectionPairs As List(Of STEM_INFLECTIONLIST) = New List(Of STEM_INFLECTIONLIST)()
 
         stemEndingPairs = generateStemEndingPairs(LatinWord)
