@@ -15,7 +15,6 @@ Public Class bas_45_PostProcessToEnglishBox
     ''' Rebuilds both dictionaries from scratch. For a given word text only the first parse array
     ''' seen is kept, and for a given word pair only the first compound.
     ''' </summary>
-    <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining Or System.Runtime.CompilerServices.MethodImplOptions.NoOptimization)>
     Public Sub processLWAtoHashMaps(LatinWordArray() As LatinWordType)
 
         Dim sMethod_FQN As String = System.Reflection.MethodBase.GetCurrentMethod().Name
@@ -101,7 +100,7 @@ error_handler:
     ''' then the word's own meaning. Words that threw give "ERROR==", unparsed words "UNKNOWN==",
     ''' and an empty meaning "UNSET==".
     ''' </summary>
-    <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining Or System.Runtime.CompilerServices.MethodImplOptions.NoOptimization)> Public Function generateOutputTxtFromLatinWordArray(ByVal p_LatinWordArray() As LatinWordType) As String
+    Public Function generateOutputTxtFromLatinWordArray(ByVal p_LatinWordArray() As LatinWordType) As String
         
         Dim sMethod_FQN As String = System.Reflection.MethodBase.GetCurrentMethod().Name
 

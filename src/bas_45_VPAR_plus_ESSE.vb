@@ -151,8 +151,7 @@ ERROR_HANDLER_BLOCK:
         ' for the chain that follows.
         If IS_SUM(nextWord) Then
             result = process_sum(thisWordParseArray, nextWord)
-            Dim r As PARSE_RECORD() = parseListToArray(result)
-            Return r
+            Return parseListToArray(result)
         End If
         If IS_ESSE(nextWord) Or IS_FUISSE(nextWord) Then
             result = process_esse_fuisse(thisWordParseArray, nextWord)

@@ -100,15 +100,6 @@ Err_Handler:
             Dim possibleStemNormalisedWithoutPrefix = Subtract_Prefix(wordWithoutSuffixNormal, PREFIX, CONNECT)
             If possibleStemNormalisedWithoutPrefix = wordWithoutSuffixNormal Then Continue For
 
-            Dim modifiedPossibleStem As String = stemEndlist.possibleStem
-            Dim modifiedWordWithoutSuffixNormal As String = wordWithoutSuffixNormal
-            If modifiedPossibleStem.Length > modifiedWordWithoutSuffixNormal.Length Then
-                modifiedPossibleStem = modifiedPossibleStem.Substring(0, modifiedWordWithoutSuffixNormal.Length)
-            End If
-            Dim ll As Integer = modifiedWordWithoutSuffixNormal.Length - possibleStemNormalisedWithoutPrefix.Length
-            Dim w3 As String = modifiedPossibleStem.Substring(0 + ll)
-
-            'if W3 and possibleStemNormalisedWithoutPrefix are not the same, we need to put pre and suffix back on
             Dim newEndList As STEM_INFLECTIONLIST = New STEM_INFLECTIONLIST(stemEndlist)
             ' This gives the unnormalised stem with both the suffix and the prefix removed.
             newEndList.possibleStem = workOutPossibleStem(stemEndlist.possibleStem, stemEndlist.possibleStemNormalised, wordWithoutSuffixNormal, possibleStemNormalisedWithoutPrefix)

@@ -96,12 +96,11 @@ Public Class bas_80_LoadHelp
 
       ' Purpose: the file name is given (with the folder).  Just return the file name.
 
-      Dim aa As New List(Of String)
+      Dim fileNames As New List(Of String)
       For Each origName As String In files
-        Dim newName As String = stripName(folderName, origName)
-        aa.Add(newName)
+        fileNames.Add(stripName(folderName, origName))
       Next
-      Return aa
+      Return fileNames
 
     Catch ex As Exception
       Throw New SystemException("Unable to read help folder " & folderName)
@@ -112,8 +111,7 @@ Public Class bas_80_LoadHelp
   Public Function stripName(folderName As String, fileName As String) As String
     ' fileName must start with folderName. For example, "C:\ql\help\" is 11 characters, so
     ' "C:\ql\help\X.htm" gives "X.htm".
-    Dim aa As String = fileName.Substring(folderName.Length)
-    Return aa
+    Return fileName.Substring(folderName.Length)
   End Function
 
   Public Function stripDotHtm(filename As String) As String
@@ -133,8 +131,7 @@ Public Class bas_80_LoadHelp
     Try
       Dim location As String = SpringFilePathConfig.getLocationOfFiles()
       fullName = AddTrailingSlash(location) & "help\" & helpfileName
-      Dim cc As String = My.Computer.FileSystem.ReadAllText(fullName)
-      Return cc
+      Return My.Computer.FileSystem.ReadAllText(fullName)
     Catch ex As Exception
       Throw New SystemException("Unable to read help file " & fullName)
     End Try

@@ -51,9 +51,7 @@ Public Class rtbMouseInfo
         ' coordinates.
         Dim m As Point = Cursor.Position
         Dim x As Point = rtb.PointToClient(m)
-        Dim index As Integer = rtb.GetCharIndexFromPosition(x)
-
-        Return index
+        Return rtb.GetCharIndexFromPosition(x)
     End Function
 
     ''' <summary>

@@ -44,8 +44,7 @@ Public Class bas_71_Meaning_Verb
 
         Dim VerbMeaning As VerbMeaningType = buildVerbMeaning(TVM, sNumber, Person, p_KIND, p_MeanBase, isPeriphrastic)
 
-        verbDdisplayMeaning = assembleVerbMeaningToString(VerbMeaning, p_MeanBase, Person).Trim
-        Return verbDdisplayMeaning
+        Return assembleVerbMeaningToString(VerbMeaning, p_MeanBase, Person).Trim
 
     End Function
 
